@@ -1,12 +1,11 @@
-Imports System.Diagnostics
-Imports System.IO
-Imports System.Reflection
-Imports Xunit
-
 ' One class, so the tests that show windows run one after another.
 Public Class JobTests
 
-    Private Shared ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", ".."))
+    ' Puts stubs/ at the front of PATH once, so Shell finds the explorer stand-in.
+    Shared Sub New()
+        Dim stubs = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", "..", "stubs"))
+        Environment.SetEnvironmentVariable("PATH", stubs & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
+    End Sub
 
     ' Raises a control's event the way a click does, through its protected On... method.
     Private Shared Sub Raise(target As Control, method As String, e As EventArgs)
@@ -62,7 +61,6 @@ Public Class JobTests
     Public Sub Links_HandTheirAddressToExplorer(link As String, address As String)
         Dim log = Path.GetTempFileName()
         Environment.SetEnvironmentVariable("EXPLORER_LOG", log)
-        Environment.SetEnvironmentVariable("PATH", Path.Combine(Root, "stubs") & Path.PathSeparator & Environment.GetEnvironmentVariable("PATH"))
         Dim about = MTASA_Lua_Compiler_GUI.My.Forms.Form2
         Dim label = CType(about.Controls(link), LinkLabel)
         Raise(label, "OnLinkClicked", New LinkLabelLinkClickedEventArgs(label.Links(0)))
